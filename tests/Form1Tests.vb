@@ -28,12 +28,18 @@ Public Class Form1Tests
     ' アドレスを入れて「とぶ」を押し、ページの読み込み完了を待つ
     Private Sub Go(ByVal f As Form1, ByVal url As String)
         Find(f, "TextBox1").Text = url
-        CType(Find(f, "Button1"), Button).PerformClick()
+        Click(f, "Button1")
         WaitFor(Function() Find(f, "Button1").Text = "とぶ")
     End Sub
 
     Private Sub Click(ByVal f As Form1, ByVal name As String)
         CType(Find(f, name), Button).PerformClick()
+    End Sub
+
+    ' 読み込み完了でアドレス欄が url になるのを待って確かめる
+    Private Sub AssertAddress(ByVal f As Form1, ByVal url As String)
+        WaitFor(Function() Find(f, "TextBox1").Text = url)
+        Assert.Equal(url, Find(f, "TextBox1").Text)
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -92,11 +98,9 @@ Public Class Form1Tests
         Go(f, Page1)
         Go(f, Page2)
         Click(f, "Button2")
-        WaitFor(Function() Find(f, "TextBox1").Text = Page1)
-        Assert.Equal(Page1, Find(f, "TextBox1").Text)
+        AssertAddress(f, Page1)
         Click(f, "Button3")
-        WaitFor(Function() Find(f, "TextBox1").Text = Page2)
-        Assert.Equal(Page2, Find(f, "TextBox1").Text)
+        AssertAddress(f, Page2)
     End Sub
 
     <Fact>
@@ -105,8 +109,7 @@ Public Class Form1Tests
         Go(f, Page1)
         Find(f, "TextBox1").Text = "typing"
         Click(f, "Button4")
-        WaitFor(Function() Find(f, "TextBox1").Text = Page1)
-        Assert.Equal(Page1, Find(f, "TextBox1").Text)
+        AssertAddress(f, Page1)
     End Sub
 
     <Fact>
@@ -148,8 +151,7 @@ Public Class Form1Tests
         Assert.Contains("name=""userPass"" value=""pw&quot;2""", html)
         Assert.Contains("name=""regurl"" value=""http://page1.example/?a=1&amp;b=2""", html)
         Assert.Contains("name=""cate"" value=""&lt;cate&gt;""", html)
-        WaitFor(Function() Find(f, "TextBox1").Text = "C:\updata.html")
-        Assert.Equal("C:\updata.html", Find(f, "TextBox1").Text)
+        AssertAddress(f, "C:\updata.html")
     End Sub
 
     <Fact>
