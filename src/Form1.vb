@@ -97,7 +97,7 @@ Public Class Form1
 
         ' 値を設定
         key.SetValue("key", strIdReg)
-        key2.SetValue("key", strPwReg)
+        key2.SetValue("key", Security.Cryptography.ProtectedData.Protect(System.Text.Encoding.UTF8.GetBytes(strPwReg), Nothing, Security.Cryptography.DataProtectionScope.CurrentUser))
 
         ' キーのハンドルを閉じる（必須）
         key.Close()
@@ -126,6 +126,7 @@ Public Class Form1
         obj = key.GetValue("key")
         obj2 = key2.GetValue("key")
         strIdReg2 = CType(obj, String)
+        If TypeOf obj2 Is Byte() Then obj2 = System.Text.Encoding.UTF8.GetString(Security.Cryptography.ProtectedData.Unprotect(obj2, Nothing, Security.Cryptography.DataProtectionScope.CurrentUser))
         strPwReg2 = CType(obj2, String)
 
         strIdReg = strIdReg2

@@ -65,6 +65,8 @@ Public Class Form1Tests
         Find(f, "TextBox3").Text = "saved-id"
         Find(f, "TextBox4").Text = "saved-pw"
         Click(f, "btnIdSave")
+        ' パスワードは平文では置かない
+        Assert.NotEqual(Of Object)("saved-pw", Microsoft.Win32.Registry.CurrentUser.OpenSubKey("piry\userPw").GetValue("key"))
         Dim g As Form1 = Start()
         Assert.Equal("saved-id", Find(g, "TextBox3").Text)
         Assert.Equal("saved-pw", Find(g, "TextBox4").Text)
