@@ -78,7 +78,7 @@ Public Class Form1
     Private Sub Button7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button7.Click
         WriteFile()
         Dim URL As String
-        URL = "C:\updata.html"
+        URL = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData, Environment.SpecialFolderOption.Create), "updata.html")
         Me.AxWebBrowser1.Navigate2(URL)
     End Sub
 
@@ -160,7 +160,7 @@ Public Class Form1
         Dim ts As Scripting.TextStream
         fso = New Scripting.FileSystemObject
 
-        ts = fso.CreateTextFile("C:\updata.html", True, False)
+        ts = fso.CreateTextFile(IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData, Environment.SpecialFolderOption.Create), "updata.html"), True, False)
         ts.WriteLine("<HTML>")
         ts.WriteLine("<HEAD>")
         ts.WriteLine("<TITLE>お気に入り追加画面</TITLE>")
@@ -168,7 +168,7 @@ Public Class Form1
         ts.WriteLine("<BODY>")
         ts.WriteLine("")
         ts.WriteLine("")
-        ts.WriteLine("<FORM method=""POST"" action=""http://www.bookmarks.example/share/add.php"">")
+        ts.WriteLine("<FORM method=""POST"" action=""https://www.bookmarks.example/share/add.php"">")
         ts.WriteLine("<INPUT type=""text"" name=""userId"" value=""" + System.Net.WebUtility.HtmlEncode(Me.TextBox3.Text) + """><BR>")
         ts.WriteLine("<INPUT type=""password"" name=""userPass"" value=""" + System.Net.WebUtility.HtmlEncode(Me.TextBox4.Text) + """><BR>")
         ts.WriteLine("<INPUT type=""text"" name=""regurl"" value=""" + System.Net.WebUtility.HtmlEncode(Me.AxWebBrowser1.LocationURL) + """><BR>")

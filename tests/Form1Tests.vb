@@ -147,13 +147,15 @@ Public Class Form1Tests
         Find(f, "TextBox4").Text = "pw""2"
         Find(f, "TextBox2").Text = "<cate>"
         Click(f, "Button7")
-        Dim html As String = IO.File.ReadAllText("C:\updata.html")
-        Assert.Contains("<FORM method=""POST"" action=""http://www.bookmarks.example/share/add.php"">", html)
+        ' ドライブ直下ではなく、ユーザーのフォルダに書く
+        Dim file As String = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "updata.html")
+        Dim html As String = IO.File.ReadAllText(file)
+        Assert.Contains("<FORM method=""POST"" action=""https://www.bookmarks.example/share/add.php"">", html)
         Assert.Contains("name=""userId"" value=""id&amp;1""", html)
         Assert.Contains("name=""userPass"" value=""pw&quot;2""", html)
         Assert.Contains("name=""regurl"" value=""http://page1.example/?a=1&amp;b=2""", html)
         Assert.Contains("name=""cate"" value=""&lt;cate&gt;""", html)
-        AssertAddress(f, "C:\updata.html")
+        AssertAddress(f, file)
     End Sub
 
     <Fact>
