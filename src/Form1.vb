@@ -108,8 +108,6 @@ Public Class Form1
         ' レジストリキーを開いて値を取得(カレントユーザー)
         Dim key As RegistryKey
         Dim key2 As RegistryKey
-        Dim strIdReg2 As String
-        Dim strPwReg2 As String
         key = Registry.CurrentUser.OpenSubKey("piry\userId", False)
         key2 = Registry.CurrentUser.OpenSubKey("piry\userPw", False)
         If key Is Nothing Then
@@ -125,12 +123,9 @@ Public Class Form1
         Dim obj2 As Object
         obj = key.GetValue("key")
         obj2 = key2.GetValue("key")
-        strIdReg2 = CType(obj, String)
+        strIdReg = CType(obj, String)
         If TypeOf obj2 Is Byte() Then obj2 = System.Text.Encoding.UTF8.GetString(Security.Cryptography.ProtectedData.Unprotect(obj2, Nothing, Security.Cryptography.DataProtectionScope.CurrentUser))
-        strPwReg2 = CType(obj2, String)
-
-        strIdReg = strIdReg2
-        strPwReg = strPwReg2
+        strPwReg = CType(obj2, String)
 
         'キーのハンドルを閉じる（必須）
         key.Close()
